@@ -1,0 +1,189 @@
+Public Class frmEinstellungen
+
+    Private _Width As Integer
+    Private _Heigth As Integer
+    Private _WebcamIndex As Integer
+
+
+    Dim ds As New DataSet
+    Public WebcamName As String
+    Public aktuellerIndex As Integer
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Try
+            ' If SetWebcam throws, nothing is saved.
+            frmWebcam.WebCam.SetWebcam(_Width, _Heigth, _WebcamIndex)
+            frmWebcam.SaveConfigFile(txtFolder.Text, _Width, _Heigth, _WebcamIndex)
+        Catch ex As Exception
+            MessageBox.Show("Es ist folgendes Problem aufgetreten: " & ex.Message)
+        End Try
+    End Sub
+
+    Private Sub frmResolution_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        Try
+            ds.Clear()
+            ds.ReadXml(Application.StartupPath & "\" & "WebcamConfig.xml")
+            ' A missing file, table or first row throws here, and the catch below only reports it.
+            Dim dr As DataRow = ds.Tables("Config").Rows(0)
+            _Width = dr.Item("Width")
+            _Heigth = dr.Item("Height")
+
+            ' A folder chosen in this session takes precedence over the saved one.
+            If frmWebcam.TempPath = "" Then
+                txtFolder.Text = dr.Item("TempPath")
+            Else
+                txtFolder.Text = frmWebcam.TempPath
+            End If
+            DataGridView1.DataSource = ds.Tables("Webcam").DefaultView
+            ds.Tables("Webcam").DefaultView.Sort = "Index"
+            InitDgv()
+        Catch ex As Exception
+            MessageBox.Show("Es ist folgendes Problem aufgetreten: " & ex.Message)
+        End Try
+
+    End Sub
+
+    Private Sub InitDgv()
+        Try
+            DataGridView1.Columns.Clear()
+
+            Dim dgvtxtIndex As New DataGridViewTextBoxColumn
+            dgvtxtIndex.DataPropertyName = "Index"
+            dgvtxtIndex.HeaderText = "Index"
+            dgvtxtIndex.Name = "txtIndex"
+            dgvtxtIndex.ReadOnly = True
+            DataGridView1.Columns.Add(dgvtxtIndex)
+            ' CellContentClick reads the selected index through the name txtIndex.
+            DataGridView1.Columns("txtIndex").Visible = True
+
+            Dim dgvtxtName As New DataGridViewTextBoxColumn
+            dgvtxtName.DataPropertyName = "WebcamName"
+            dgvtxtName.HeaderText = "Name"
+            dgvtxtName.Name = "txtName"
+            dgvtxtName.ReadOnly = True
+            dgvtxtName.Width = 220
+            DataGridView1.Columns.Add(dgvtxtName)
+
+            Dim dgvcAktiv As New DataGridViewCheckBoxColumn
+            dgvcAktiv.DataPropertyName = "Aktiv"
+            dgvcAktiv.HeaderText = "Aktiv"
+            ' CellContentClick reacts only to this column name.
+            dgvcAktiv.Name = "cAktiv"
+            dgvcAktiv.ReadOnly = False
+            dgvcAktiv.Width = 50
+
+            DataGridView1.Columns.Add(dgvcAktiv)
+
+            Dim dbgcbtn As New DataGridViewButtonColumn
+            dbgcbtn.HeaderText = "Aktivieren ?"
+            dbgcbtn.Name = "btnAktivieren"
+
+            DataGridView1.Columns.Add(dbgcbtn)
+            DataGridView1.Columns("btnAktivieren").Visible = False
+
+        Catch ex As Exception
+            MessageBox.Show("Es ist folgendes Problem aufgetreten: " & ex.Message)
+        End Try
+    End Sub
+    Private Sub btnFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFolder.Click
+        Try
+            If fbd.ShowDialog = Windows.Forms.DialogResult.OK Then
+                txtFolder.Text = fbd.SelectedPath
+                frmWebcam.TempPath = txtFolder.Text
+                ' The folder is saved on OK, without waiting for Übernehmen.
+                frmWebcam.SaveConfigFile(txtFolder.Text)
+            End If
+        Catch ex As Exception
+            MessageBox.Show("Es ist folgendes Problem aufgetreten: " & ex.Message)
+        End Try
+    End Sub
+
+    Private Sub cbRes_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbRes.SelectedIndexChanged
+
+        ' Cases follow the order of the cbRes items, e.g. index 3 gives 640 x 360; any other index
+        ' keeps the previous size.
+        Select Case cbRes.SelectedIndex
+            Case 0
+                _Width = 160
+                _Heigth = 120
+            Case 1
+                _Width = 320
+                _Heigth = 240
+            Case 2
+                _Width = 424
+                _Heigth = 240
+            Case 3
+                _Width = 640
+                _Heigth = 360
+            Case 4
+                _Width = 800
+                _Heigth = 448
+            Case 5
+                _Width = 960
+                _Heigth = 544
+            Case 6
+                _Width = 1280
+                _Heigth = 720
+        End Select
+    End Sub
+
+    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
+        Dim dgv As New DataGridView
+        dgv = sender
+
+        If e.ColumnIndex > -1 Then
+            If dgv.Columns(e.ColumnIndex).Name = "cAktiv" Then
+                For Each dr In ds.Tables("Webcam").Rows
+                    ' Exactly one row ends up active: rows whose Index differs from the clicked
+                    ' row are unchecked, and the matching row is checked and remembered.
+                    If dr("Index") <> dgv.CurrentRow.Cells("txtIndex").Value Then
+                        dr("Aktiv") = False
+                    Else
+                        dr("Aktiv") = True
+                        _WebcamIndex = CInt(dgv.CurrentRow.Cells("txtIndex").Value)
+                    End If
+                Next
+                ' The camera switch applies immediately; ReloadDS then rebuilds the list and
+                ' writes the file.
+                frmWebcam.WebCam.SetWebcam(_Width, _Heigth, _WebcamIndex)
+                ReloadDS()
+            End If
+        End If
+    End Sub
+    Private Sub ReloadDS()
+        Try
+            Dim curName As String = WebcamName
+            Dim curIndex As Integer = _WebcamIndex
+
+            ' Counting down keeps the remaining positions valid when Delete removes a row outright
+            ' instead of only marking it.
+            For i = ds.Tables("Webcam").Rows.Count - 1 To 0 Step -1
+                ds.Tables("Webcam").Rows(i).Delete()
+            Next
+            For i = 0 To frmWebcam.WebCam.Touchless1.Cameras.Count - 1
+                Dim dr As DataRow = ds.Tables("Webcam").NewRow
+                dr.Item("Index") = i
+                dr.Item("WebcamName") = frmWebcam.WebCam.Touchless1.Cameras(i).ToString
+                dr.Item("Aktiv") = False
+                ds.Tables("Webcam").Rows.Add(dr)
+            Next
+
+            For Each dr As DataRow In ds.Tables("Webcam").Rows
+                ' The previous camera is re-marked only if both position and name still match, so
+                ' a different device now at that index stays inactive.
+                If CBool(dr.Item("Index") = curIndex And dr.Item("WebcamName") = curName) Then
+                    dr.Item("Aktiv") = True
+                End If
+            Next
+            ' Overwrites the file read at load, Config table included.
+            ds.WriteXml(Application.StartupPath & "\" & "WebcamConfig.xml")
+
+        Catch ex As Exception
+            MessageBox.Show("Es ist folgendes Problem aufgetreten: " & ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
+        ReloadDS()
+    End Sub
+End Class
