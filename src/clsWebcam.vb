@@ -33,7 +33,7 @@ Public Class clsWebcam
 
     Public Structure BITMAPINFO
         Dim Header As BITMAPINFOHEADER
-        Dim Colors() As Integer
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=1)> Dim Colors() As Integer
     End Structure
 
     ''' <summary>

@@ -21,7 +21,7 @@ Public Class frmEinstellungen
 
     Private Sub frmResolution_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            ds.Clear()
+            ds = New DataSet
             ds.ReadXml(Application.StartupPath & "\" & "WebcamConfig.xml")
             ' A missing file, table or first row throws here, and the catch below only reports it.
             Dim dr As DataRow = ds.Tables("Config").Rows(0)
@@ -34,6 +34,16 @@ Public Class frmEinstellungen
             Else
                 txtFolder.Text = frmWebcam.TempPath
             End If
+            ' ReadXml gives Aktiv as text; the Aktiv check box shows only a Boolean.
+            Dim dtWebcam As DataTable = ds.Tables("Webcam").Clone()
+            dtWebcam.Columns("Aktiv").DataType = GetType(Boolean)
+            For Each drCam As DataRow In ds.Tables("Webcam").Rows
+                dtWebcam.ImportRow(drCam)
+            Next
+            ds.Tables.Remove("Webcam")
+            ds.Tables.Add(dtWebcam)
+            _WebcamIndex = aktuellerIndex
+            DataGridView1.AutoGenerateColumns = False
             DataGridView1.DataSource = ds.Tables("Webcam").DefaultView
             ds.Tables("Webcam").DefaultView.Sort = "Index"
             InitDgv()
@@ -146,6 +156,7 @@ Public Class frmEinstellungen
                 ' The camera switch applies immediately; ReloadDS then rebuilds the list and
                 ' writes the file.
                 frmWebcam.WebCam.SetWebcam(_Width, _Heigth, _WebcamIndex)
+                dgv.EndEdit()
                 ReloadDS()
             End If
         End If
@@ -160,6 +171,7 @@ Public Class frmEinstellungen
             For i = ds.Tables("Webcam").Rows.Count - 1 To 0 Step -1
                 ds.Tables("Webcam").Rows(i).Delete()
             Next
+            ds.Tables("Webcam").AcceptChanges()
             For i = 0 To frmWebcam.WebCam.Touchless1.Cameras.Count - 1
                 Dim dr As DataRow = ds.Tables("Webcam").NewRow
                 dr.Item("Index") = i

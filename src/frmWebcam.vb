@@ -274,7 +274,7 @@ Public Class frmWebcam
 
     End Function
 
-    Public Sub SaveConfigFile(ByVal TempPath As String, ByVal Width As Integer, ByVal Height As Integer, ByVal Idx As Integer)
+    Public Sub SaveConfigFile(ByVal TempPath As String, Optional ByVal Width As Integer = 0, Optional ByVal Height As Integer = 0, Optional ByVal Idx As Integer = -1)
         Try
             Dim tmpDataSet As New DataSet
             tmpDataSet.ReadXml(Application.StartupPath & "\WebcamConfig.xml")
@@ -480,7 +480,9 @@ Public Class frmWebcam
             ScaleEncoderParameters.Param(0) = ScaleEncoderParameter
             Dim tmpBitmap As System.Drawing.Bitmap = bmpNew
             'Das neue Bild mit den gesetzten Parametern in die Datei speichern
-            tmpBitmap.Save(dest, jpegICI, ScaleEncoderParameters)
+            Using fs As New FileStream(dest, FileMode.Create)
+                tmpBitmap.Save(fs, jpegICI, ScaleEncoderParameters)
+            End Using
 
             bmpNew.Dispose()
             Return True
