@@ -171,7 +171,6 @@ Public Class frmEinstellungen
             For i = ds.Tables("Webcam").Rows.Count - 1 To 0 Step -1
                 ds.Tables("Webcam").Rows(i).Delete()
             Next
-            ds.Tables("Webcam").AcceptChanges()
             For i = 0 To frmWebcam.WebCam.Touchless1.Cameras.Count - 1
                 Dim dr As DataRow = ds.Tables("Webcam").NewRow
                 dr.Item("Index") = i
