@@ -186,7 +186,11 @@ Public Class frmEinstellungen
                     dr.Item("Aktiv") = True
                 End If
             Next
-            ' Overwrites the file read at load, Config table included.
+            ' The Config row is taken from the file as it is now, so what "..." and Übernehmen
+            ' saved since the load stays.
+            Dim dsFile As New DataSet
+            dsFile.ReadXml(Application.StartupPath & "\" & "WebcamConfig.xml")
+            ds.Tables("Config").Rows(0).ItemArray = dsFile.Tables("Config").Rows(0).ItemArray
             ds.WriteXml(Application.StartupPath & "\" & "WebcamConfig.xml")
 
         Catch ex As Exception

@@ -63,6 +63,25 @@ Public Class EinstellungenTests
     End Sub
 
     <Fact>
+    Public Sub TickAndAkktualisierenKeepSavedSizeAndFolder()
+        WriteConfig(640, 480, 0)
+        Dim f As frmWebcam = Start()
+        Dim folder As String = Path.Combine(TempFolder, "Chosen")
+        Einstellungen(f, Sub(dlg)
+                             dlg.cbRes.SelectedIndex = 1
+                             dlg.Button1.PerformClick()
+                             dlg.fbd.SelectedPath = folder
+                             Modal(Sub() dlg.btnFolder.PerformClick(), Sub(browser) browser.DialogResult = DialogResult.OK)
+                             TickAktiv(dlg, 1)
+                             dlg.btnRefresh.PerformClick()
+                         End Sub)
+
+        Dim cfg As DataRow = Config().Tables("Config").Rows(0)
+        Assert.Equal({"320", "240", folder}, {cfg("Width"), cfg("Height"), cfg("TempPath")})
+        Assert.Equal({"CamB"}, ActiveCameras())
+    End Sub
+
+    <Fact>
     Public Sub AkktualisierenListsConnectedCamerasWithActiveTicked()
         WriteConfig(640, 480, 1)
         Dim f As frmWebcam = Start()
