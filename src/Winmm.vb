@@ -18,6 +18,10 @@ Public Class WinMM
     Declare Auto Function PlaySound Lib "Winmm.dll" (ByVal data() As Byte, _
                    ByVal hMod As IntPtr, ByVal dwFlags As UInt32) As Boolean
 
+    ' The sound plays on after PlaySound returns, so its data stays pinned until the next sound
+    ' replaces it.
+    Private Shared Pinned As GCHandle
+
     ''' <summary>
     ''' Resource names are the assembly name, a dot, then wav; an unknown name plays nothing and
     ''' raises no error.
@@ -32,8 +36,12 @@ Public Class WinMM
 
         Dim b(CInt(s.Length - 1)) As Byte
         s.Read(b, 0, CInt(s.Length))
+        s.Close()
         ' SND_MEMORY makes b the WAV data itself; SND_ASYNC returns before playback ends.
-        WinMM.PlaySound(b, IntPtr.Zero, WinMM.SND_MEMORY Or WinMM.SND_ASYNC)
+        Dim old As GCHandle = Pinned
+        Pinned = GCHandle.Alloc(b, GCHandleType.Pinned)
+        WinMM.PlaySound(Pinned.AddrOfPinnedObject(), IntPtr.Zero, WinMM.SND_MEMORY Or WinMM.SND_ASYNC)
+        If old.IsAllocated Then old.Free()
     End Sub
 
 End Class

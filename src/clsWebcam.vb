@@ -120,7 +120,7 @@ Public Class clsWebcam
             dataset.Tables("Webcam").Rows.Add(DS_Row)
         Else
             'Webcam already exist
-            DS_Row = CType(dataset.Tables("Webcam").Rows(Index), DataRow)
+            DS_Row = view(rowIndex).Row
             DS_Row.BeginEdit()
             DS_Row.Item("Index") = Index
             DS_Row.Item("WebcamName") = Name

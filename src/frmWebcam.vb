@@ -44,10 +44,13 @@ Public Class frmWebcam
             ' are cut off on screen, not in bm_dest.
             picImage.SizeMode = PictureBoxSizeMode.CenterImage
 
-            Dim sliderPos As Integer = Integer.Parse(resizingTrackBar.Value)
+            ' A slider at 0 shows the part at its own size, as at 1.
+            Dim sliderPos As Integer = Math.Max(1, Integer.Parse(resizingTrackBar.Value))
             resizingImageBox.Image = cropBitmap
 
             bm_source = New Bitmap(resizingImageBox.Image)
+            ' The zoomed picture shown before is released once the new one is shown.
+            Dim prev_dest As Bitmap = bm_dest
             'Neue Bitmap bm_dest erschaffen. 
             bm_dest = New Bitmap(CInt(bm_source.Width * sliderPos), CInt(bm_source.Height * sliderPos))
 
@@ -56,8 +59,12 @@ Public Class frmWebcam
 
             'Zielbitmap von neu erschaffener Grafik einzoomen und Quelle zuweisen.
             gr_dest.DrawImage(bm_source, 0, 0, bm_dest.Width + i, bm_dest.Height + i)
+            gr_dest.Dispose()
+            bm_source.Dispose()
+            resizingImageBox.Dispose()
             'Und die neue Bitmap dem Bildelement zuweisen
             picImage.Image = bm_dest
+            If prev_dest IsNot Nothing Then prev_dest.Dispose()
             lblRes.Text = "Auflösung: " & bm_dest.Width & " x " & bm_dest.Height
             lblRes.Visible = True
             tempCnt = True
@@ -72,6 +79,9 @@ Public Class frmWebcam
 
     Private Sub picWebcam_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picWebcam.MouseDown
         Try
+            ' A click without a drag, or with another button, chooses no new part.
+            cropWidth = 0
+            cropHeight = 0
             ' start selecting rectangle
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 cropX = e.X
@@ -108,13 +118,15 @@ Public Class frmWebcam
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 'Look, Ma: No AutoRedraw!
                 picWebcam.Refresh()
-                ' Dragging left or up gives negative values; MouseUp only continues for a width of
-                ' at least 1.
+                ' Dragging left or up gives negative values; MouseUp only continues for a width and
+                ' a height of at least 1.
                 cropWidth = e.X - cropX
                 cropHeight = e.Y - cropY
 
                 'Die gestrichelte Linie malen
-                picWebcam.CreateGraphics().DrawRectangle(cropPen, cropX, cropY, cropWidth, cropHeight)
+                Using gr As Graphics = picWebcam.CreateGraphics()
+                    gr.DrawRectangle(cropPen, cropX, cropY, cropWidth, cropHeight)
+                End Using
 
             End If
         Catch ex As Exception
@@ -135,8 +147,8 @@ Public Class frmWebcam
             Cursor = Cursors.Default
 
             Try
-                ' A drag to the left leaves the previous selection in picImage.
-                If cropWidth < 1 Then Exit Sub
+                ' A drag to the left or upward leaves the previous selection in picImage.
+                If cropWidth < 1 Or cropHeight < 1 Then Exit Sub
 
                 'Den sichtbaren Ausschnitt bilden
                 picImage.SizeMode = PictureBoxSizeMode.CenterImage
@@ -150,6 +162,8 @@ Public Class frmWebcam
                 ' the control's size. Only then do the mouse coordinates, which are control
                 ' pixels, address the same pixels in old_bmp.
                 old_bmp = New Bitmap(picWebcam.Image, picWebcam.Width, picWebcam.Height)
+                ' The previous part is released once picImage shows the new one.
+                Dim prevCrop As Bitmap = cropBitmap
                 ' The crop has the selection's size in control pixels, not in camera pixels.
                 cropBitmap = New Bitmap(cropWidth, cropHeight)
 
@@ -161,9 +175,12 @@ Public Class frmWebcam
 
                 'Ausschnitt zeichnen.
                 g.DrawImage(old_bmp, 0, 0, src, GraphicsUnit.Pixel)
+                g.Dispose()
+                old_bmp.Dispose()
 
                 'Und die neue Bitmap dem Quellbildelement zuweisen
                 picImage.Image = cropBitmap
+                If prevCrop IsNot Nothing Then prevCrop.Dispose()
                 lblRes.Text = "Auflösung: " & cropBitmap.Width & " x " & cropBitmap.Height
                 lblRes.Visible = True
             Catch ex As Exception
@@ -311,11 +328,11 @@ Public Class frmWebcam
                     'Neue Webcam wurde gefunden
                     CamRow = tmpDataSet.Tables("Webcam").NewRow()
                     CamRow("Index") = Idx
-                    CamRow("WebcamName") = Me.Name
+                    CamRow("WebcamName") = WebCam.Touchless1.CurrentCamera.ToString
                     CamRow("Aktiv") = True
                     tmpDataSet.Tables("Webcam").Rows.Add(CamRow)
                 Else
-                    CamRow = tmpDataSet.Tables("Webcam").Rows(lngPos)
+                    CamRow = CamView(lngPos).Row
                     CamRow.BeginEdit()
                     ' Other rows keep their Aktiv value; nothing is reset to False here.
                     CamRow("Aktiv") = True
@@ -357,8 +374,8 @@ Public Class frmWebcam
             If Not WebCam.InitialiseWebcam(False) Then
                 'No webcam
                 MsgBox("Es wurde leider keine Webcam erkannt. Das Programm wird beendet", MsgBoxStyle.Information)
-                ' Close does not leave Load; the statements below still run.
                 Me.Close()
+                Exit Sub
             End If
 
             Dim di_Temp As New DirectoryInfo(Me.TempPath)
@@ -601,6 +618,8 @@ Public Class frmWebcam
             ' control's size (340 x 225 in the designer), regardless of the camera resolution.
             Dim src = picWebcam.DisplayRectangle
             old_bmp = New Bitmap(picWebcam.Image, picWebcam.Width, picWebcam.Height)
+            ' The previous part is released once picImage shows the new one.
+            Dim prevCrop As Bitmap = cropBitmap
             cropBitmap = New Bitmap(picWebcam.DisplayRectangle.Width, picWebcam.DisplayRectangle.Height)
 
             'Grafik-Variable für die neue Bitmap erschaffen.
@@ -611,9 +630,12 @@ Public Class frmWebcam
 
             'Ausschnitt zeichnen.
             g.DrawImage(old_bmp, 0, 0, src, GraphicsUnit.Pixel)
+            g.Dispose()
+            old_bmp.Dispose()
 
             'Und die neue Bitmap dem Quellbildelement zuweisen
             picImage.Image = cropBitmap
+            If prevCrop IsNot Nothing Then prevCrop.Dispose()
             lblRes.Text = "Auflösung: " & cropBitmap.Width & " x " & cropBitmap.Height
             lblRes.Visible = True
 
@@ -636,7 +658,11 @@ Public Class frmWebcam
 
             ' Drawn on the control surface only, so the red frame is not part of the saved JPEG
             ' and disappears at the next repaint.
-            Me.picImage.CreateGraphics().DrawRectangle(p, rec)
+            Using gr As Graphics = Me.picImage.CreateGraphics()
+                gr.DrawRectangle(p, rec)
+            End Using
+            p.Dispose()
+            g.Dispose()
 
 
         Catch ex As Exception

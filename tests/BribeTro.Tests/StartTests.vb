@@ -30,6 +30,18 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub SingleCameraIsStoredInItsOwnRow()
+        Environment.SetEnvironmentVariable("TOUCHLESS_CAMERAS", "CamA")
+        File.WriteAllText(ConfigFile, "<PN><Config><TempPath>" & TempFolder & "</TempPath><Width>640</Width><Height>480</Height></Config>" &
+            "<Webcam><Index>1</Index><WebcamName>CamB</WebcamName><Aktiv>false</Aktiv></Webcam>" &
+            "<Webcam><Index>0</Index><WebcamName>CamA</WebcamName><Aktiv>false</Aktiv></Webcam></PN>")
+        Start()
+
+        Dim rows = Config().Tables("Webcam").Rows.Cast(Of DataRow)().Select(Function(r) r("Index") & " " & r("WebcamName") & " " & r("Aktiv"))
+        Assert.Equal({"1 CamB false", "0 CamA True"}, rows)
+    End Sub
+
+    <Fact>
     Public Sub MissingTempFolderWarnsAndStartGoesOn()
         Directory.Delete(TempFolder)
         Dim f As frmWebcam = Nothing
@@ -45,7 +57,7 @@ Public Class StartTests
         Dim f As frmWebcam = Nothing
         Dim seen = Modal(Sub() f = Start())
 
-        Assert.Equal("MessageBoxForm: Es wurde leider keine Webcam erkannt. Das Programm wird beendet", seen(0))
+        Assert.Equal({"MessageBoxForm: Es wurde leider keine Webcam erkannt. Das Programm wird beendet"}, seen)
         Assert.False(f.Visible)
     End Sub
 
