@@ -236,11 +236,11 @@ Public Class clsWebcam
     ''' Nothing.
     ''' </summary>
     Public Function GetFrame() As Bitmap
-        Dim bir As Bitmap = Touchless1.CurrentCamera.GetCurrentImage
-        If IsNothing(bir) = True Then
-            bir = New Bitmap(640, 480)
+        Dim frame As Bitmap = Touchless1.CurrentCamera.GetCurrentImage
+        If IsNothing(frame) = True Then
+            frame = New Bitmap(640, 480)
         End If
-        Return bir
+        Return frame
     End Function
 
     ''' <summary>

@@ -23,7 +23,7 @@ Partial Class frmEinstellungen
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmEinstellungen))
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.btnApply = New System.Windows.Forms.Button()
         Me.btnFolder = New System.Windows.Forms.Button()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.txtFolder = New System.Windows.Forms.TextBox()
@@ -36,14 +36,14 @@ Partial Class frmEinstellungen
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'Button1
+        'btnApply
         '
-        Me.Button1.Location = New System.Drawing.Point(406, 154)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(142, 23)
-        Me.Button1.TabIndex = 10
-        Me.Button1.Text = "Übernehmen"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.btnApply.Location = New System.Drawing.Point(406, 154)
+        Me.btnApply.Name = "btnApply"
+        Me.btnApply.Size = New System.Drawing.Size(142, 23)
+        Me.btnApply.TabIndex = 10
+        Me.btnApply.Text = "Übernehmen"
+        Me.btnApply.UseVisualStyleBackColor = True
         '
         'btnFolder
         '
@@ -132,7 +132,7 @@ Partial Class frmEinstellungen
         Me.Controls.Add(Me.btnFolder)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.txtFolder)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnApply)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
@@ -144,7 +144,7 @@ Partial Class frmEinstellungen
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnApply As System.Windows.Forms.Button
     Friend WithEvents btnFolder As System.Windows.Forms.Button
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents txtFolder As System.Windows.Forms.TextBox

@@ -1,7 +1,7 @@
 Public Class frmEinstellungen
 
     Private _Width As Integer
-    Private _Heigth As Integer
+    Private _Height As Integer
     Private _WebcamIndex As Integer
 
 
@@ -9,24 +9,24 @@ Public Class frmEinstellungen
     Public WebcamName As String
     Public aktuellerIndex As Integer
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
         Try
             ' If SetWebcam throws, nothing is saved.
-            frmWebcam.WebCam.SetWebcam(_Width, _Heigth, _WebcamIndex)
-            frmWebcam.SaveConfigFile(txtFolder.Text, _Width, _Heigth, _WebcamIndex)
+            frmWebcam.WebCam.SetWebcam(_Width, _Height, _WebcamIndex)
+            frmWebcam.SaveConfigFile(txtFolder.Text, _Width, _Height, _WebcamIndex)
         Catch ex As Exception
             MessageBox.Show("Es ist folgendes Problem aufgetreten: " & ex.Message)
         End Try
     End Sub
 
-    Private Sub frmResolution_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmEinstellungen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ds = New DataSet
             ds.ReadXml(Application.StartupPath & "\" & "WebcamConfig.xml")
             ' A missing file, table or first row throws here, and the catch below only reports it.
             Dim dr As DataRow = ds.Tables("Config").Rows(0)
             _Width = dr.Item("Width")
-            _Heigth = dr.Item("Height")
+            _Height = dr.Item("Height")
 
             ' A folder chosen in this session takes precedence over the saved one.
             If frmWebcam.TempPath = "" Then
@@ -84,11 +84,11 @@ Public Class frmEinstellungen
 
             DataGridView1.Columns.Add(dgvcAktiv)
 
-            Dim dbgcbtn As New DataGridViewButtonColumn
-            dbgcbtn.HeaderText = "Aktivieren ?"
-            dbgcbtn.Name = "btnAktivieren"
+            Dim dgvcbtn As New DataGridViewButtonColumn
+            dgvcbtn.HeaderText = "Aktivieren ?"
+            dgvcbtn.Name = "btnAktivieren"
 
-            DataGridView1.Columns.Add(dbgcbtn)
+            DataGridView1.Columns.Add(dgvcbtn)
             DataGridView1.Columns("btnAktivieren").Visible = False
 
         Catch ex As Exception
@@ -115,25 +115,25 @@ Public Class frmEinstellungen
         Select Case cbRes.SelectedIndex
             Case 0
                 _Width = 160
-                _Heigth = 120
+                _Height = 120
             Case 1
                 _Width = 320
-                _Heigth = 240
+                _Height = 240
             Case 2
                 _Width = 424
-                _Heigth = 240
+                _Height = 240
             Case 3
                 _Width = 640
-                _Heigth = 360
+                _Height = 360
             Case 4
                 _Width = 800
-                _Heigth = 448
+                _Height = 448
             Case 5
                 _Width = 960
-                _Heigth = 544
+                _Height = 544
             Case 6
                 _Width = 1280
-                _Heigth = 720
+                _Height = 720
         End Select
     End Sub
 
@@ -155,7 +155,7 @@ Public Class frmEinstellungen
                 Next
                 ' The camera switch applies immediately; ReloadDS then rebuilds the list and
                 ' writes the file.
-                frmWebcam.WebCam.SetWebcam(_Width, _Heigth, _WebcamIndex)
+                frmWebcam.WebCam.SetWebcam(_Width, _Height, _WebcamIndex)
                 dgv.EndEdit()
                 ReloadDS()
             End If

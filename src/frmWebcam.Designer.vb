@@ -31,8 +31,8 @@ Partial Class frmWebcam
         Me.DateiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EndeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExtrasToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.WebcamEigenschaftenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EinstellungenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.VideoFormatToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.InfoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.btnCapture = New System.Windows.Forms.Button()
@@ -97,22 +97,22 @@ Partial Class frmWebcam
         '
         'ExtrasToolStripMenuItem
         '
-        Me.ExtrasToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EinstellungenToolStripMenuItem, Me.VideoFormatToolStripMenuItem})
+        Me.ExtrasToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.WebcamEigenschaftenToolStripMenuItem, Me.EinstellungenToolStripMenuItem})
         Me.ExtrasToolStripMenuItem.Name = "ExtrasToolStripMenuItem"
         Me.ExtrasToolStripMenuItem.Size = New System.Drawing.Size(49, 20)
         Me.ExtrasToolStripMenuItem.Text = "Extras"
+        '
+        'WebcamEigenschaftenToolStripMenuItem
+        '
+        Me.WebcamEigenschaftenToolStripMenuItem.Name = "WebcamEigenschaftenToolStripMenuItem"
+        Me.WebcamEigenschaftenToolStripMenuItem.Size = New System.Drawing.Size(198, 22)
+        Me.WebcamEigenschaftenToolStripMenuItem.Text = "Webcam Eigenschaften"
         '
         'EinstellungenToolStripMenuItem
         '
         Me.EinstellungenToolStripMenuItem.Name = "EinstellungenToolStripMenuItem"
         Me.EinstellungenToolStripMenuItem.Size = New System.Drawing.Size(198, 22)
-        Me.EinstellungenToolStripMenuItem.Text = "Webcam Eigenschaften"
-        '
-        'VideoFormatToolStripMenuItem
-        '
-        Me.VideoFormatToolStripMenuItem.Name = "VideoFormatToolStripMenuItem"
-        Me.VideoFormatToolStripMenuItem.Size = New System.Drawing.Size(198, 22)
-        Me.VideoFormatToolStripMenuItem.Text = "Einstellungen"
+        Me.EinstellungenToolStripMenuItem.Text = "Einstellungen"
         '
         'ToolStripMenuItem1
         '
@@ -246,8 +246,8 @@ Partial Class frmWebcam
     Friend WithEvents DateiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents EndeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExtrasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WebcamEigenschaftenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents EinstellungenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents VideoFormatToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents InfoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents lblZoom As System.Windows.Forms.Label

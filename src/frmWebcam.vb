@@ -350,7 +350,7 @@ Public Class frmWebcam
 
 #End Region
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmWebcam_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'Config laden
             Dim tmpFi As New FileInfo(Application.StartupPath & "\WebcamConfig.xml")
@@ -418,7 +418,7 @@ Public Class frmWebcam
         Me.Close()
     End Sub
 
-    Private Sub EinstellungenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EinstellungenToolStripMenuItem.Click
+    Private Sub WebcamEigenschaftenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebcamEigenschaftenToolStripMenuItem.Click
         Try
             Me.WebCam.ShowSettingsDialogue()
         Catch ex As Exception
@@ -426,7 +426,7 @@ Public Class frmWebcam
         End Try
     End Sub
 
-    Private Sub VideoFormatToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VideoFormatToolStripMenuItem.Click
+    Private Sub EinstellungenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EinstellungenToolStripMenuItem.Click
         Try
             frmEinstellungen.ShowDialog()
         Catch ex As Exception

@@ -6,7 +6,7 @@ Public Class EinstellungenTests
 
     ''' <summary>Opens Extras > Einstellungen and runs inside while it shows.</summary>
     Private Sub Einstellungen(ByVal f As frmWebcam, ByVal inside As Action(Of frmEinstellungen))
-        Modal(Sub() f.VideoFormatToolStripMenuItem.PerformClick(), Sub(dlg) inside(CType(dlg, frmEinstellungen)))
+        Modal(Sub() f.EinstellungenToolStripMenuItem.PerformClick(), Sub(dlg) inside(CType(dlg, frmEinstellungen)))
     End Sub
 
     ''' <summary>A click on the Aktiv box of a row, as the grid handles it.</summary>
@@ -38,7 +38,7 @@ Public Class EinstellungenTests
         Dim f As frmWebcam = Start()
         Einstellungen(f, Sub(dlg)
                              dlg.cbRes.SelectedIndex = 1
-                             dlg.Button1.PerformClick()
+                             dlg.btnApply.PerformClick()
                          End Sub)
 
         Assert.Equal(New Size(320, 240), f.WebCam.GetFrame().Size)
@@ -69,7 +69,7 @@ Public Class EinstellungenTests
         Dim folder As String = Path.Combine(TempFolder, "Chosen")
         Einstellungen(f, Sub(dlg)
                              dlg.cbRes.SelectedIndex = 1
-                             dlg.Button1.PerformClick()
+                             dlg.btnApply.PerformClick()
                              dlg.fbd.SelectedPath = folder
                              Modal(Sub() dlg.btnFolder.PerformClick(), Sub(browser) browser.DialogResult = DialogResult.OK)
                              TickAktiv(dlg, 1)
@@ -101,7 +101,7 @@ Public Class EinstellungenTests
         Dim f As frmWebcam = Start()
         Einstellungen(f, Sub(dlg)
                              dlg.cbRes.SelectedIndex = 0
-                             dlg.Button1.PerformClick()
+                             dlg.btnApply.PerformClick()
                          End Sub)
 
         Assert.Equal("CamB", f.WebCam.Touchless1.CurrentCamera.ToString)

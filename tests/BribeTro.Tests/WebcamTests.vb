@@ -49,7 +49,7 @@ Public Class WebcamTests
     <Fact>
     Public Sub WebcamEigenschaftenShowsCameraDialog()
         Dim f As frmWebcam = Start()
-        Assert.Equal({"Form: CamA"}, Modal(Sub() f.EinstellungenToolStripMenuItem.PerformClick()))
+        Assert.Equal({"Form: CamA"}, Modal(Sub() f.WebcamEigenschaftenToolStripMenuItem.PerformClick()))
     End Sub
 
     <Fact>
