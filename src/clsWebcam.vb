@@ -140,14 +140,10 @@ Public Class clsWebcam
     Private Function GetConfig_Value(ByVal Table As String, ByVal Column As String, Optional ByVal Value As Object = Nothing) As String
         Dim dataset As New DataSet()
         dataset.ReadXml(Application.StartupPath & "\WebcamConfig.xml")
-        Dim DS_Row As DataRow = Nothing
-        Dim GetValue As String = ""
 
         Select Case Table
             Case "Config"
-                DS_Row = CType(dataset.Tables(Table).Rows(0), DataRow)
-                GetValue = DS_Row.Item(Column).ToString
-                Return GetValue
+                Return dataset.Tables(Table).Rows(0).Item(Column).ToString
 
             Case "Webcam"
                 Dim view As DataView = New DataView(dataset.Tables(Table))

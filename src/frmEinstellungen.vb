@@ -22,7 +22,7 @@ Public Class frmEinstellungen
     Private Sub frmEinstellungen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ds = New DataSet
-            ds.ReadXml(Application.StartupPath & "\" & "WebcamConfig.xml")
+            ds.ReadXml(Application.StartupPath & "\WebcamConfig.xml")
             ' A missing file, table or first row throws here, and the catch below only reports it.
             Dim dr As DataRow = ds.Tables("Config").Rows(0)
             _Width = dr.Item("Width")
@@ -138,8 +138,7 @@ Public Class frmEinstellungen
     End Sub
 
     Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
-        Dim dgv As New DataGridView
-        dgv = sender
+        Dim dgv As DataGridView = sender
 
         If e.ColumnIndex > -1 Then
             If dgv.Columns(e.ColumnIndex).Name = "cAktiv" Then
@@ -189,9 +188,9 @@ Public Class frmEinstellungen
             ' The Config row is taken from the file as it is now, so what "..." and Übernehmen
             ' saved since the load stays.
             Dim dsFile As New DataSet
-            dsFile.ReadXml(Application.StartupPath & "\" & "WebcamConfig.xml")
+            dsFile.ReadXml(Application.StartupPath & "\WebcamConfig.xml")
             ds.Tables("Config").Rows(0).ItemArray = dsFile.Tables("Config").Rows(0).ItemArray
-            ds.WriteXml(Application.StartupPath & "\" & "WebcamConfig.xml")
+            ds.WriteXml(Application.StartupPath & "\WebcamConfig.xml")
 
         Catch ex As Exception
             MessageBox.Show("Es ist folgendes Problem aufgetreten: " & ex.Message)

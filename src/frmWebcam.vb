@@ -39,20 +39,18 @@ Public Class frmWebcam
             Dim gr_dest As Graphics
 
             'Nur den sichtbaren Ausschnitt bilden (siehe auch Methode picWebcam_MouseUp)
-            Dim resizingImageBox = New PictureBox
             ' CenterImage shows an image larger than picImage only around its centre; the edges
             ' are cut off on screen, not in bm_dest.
             picImage.SizeMode = PictureBoxSizeMode.CenterImage
 
             ' A slider at 0 shows the part at its own size, as at 1.
-            Dim sliderPos As Integer = Math.Max(1, Integer.Parse(resizingTrackBar.Value))
-            resizingImageBox.Image = cropBitmap
+            Dim sliderPos As Integer = Math.Max(1, resizingTrackBar.Value)
 
-            bm_source = New Bitmap(resizingImageBox.Image)
+            bm_source = New Bitmap(cropBitmap)
             ' The zoomed picture shown before is released once the new one is shown.
             Dim prev_dest As Bitmap = bm_dest
             'Neue Bitmap bm_dest erschaffen. 
-            bm_dest = New Bitmap(CInt(bm_source.Width * sliderPos), CInt(bm_source.Height * sliderPos))
+            bm_dest = New Bitmap(bm_source.Width * sliderPos, bm_source.Height * sliderPos)
 
             'Grafik-Variable fuer die neue Bitmap erschaffen.
             gr_dest = Graphics.FromImage(bm_dest)
@@ -61,7 +59,6 @@ Public Class frmWebcam
             gr_dest.DrawImage(bm_source, 0, 0, bm_dest.Width + i, bm_dest.Height + i)
             gr_dest.Dispose()
             bm_source.Dispose()
-            resizingImageBox.Dispose()
             'Und die neue Bitmap dem Bildelement zuweisen
             picImage.Image = bm_dest
             If prev_dest IsNot Nothing Then prev_dest.Dispose()
@@ -437,7 +434,7 @@ Public Class frmWebcam
     Private Sub picImage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picImage.Click
         Try
             If Me.picImage.Image IsNot Nothing Then
-                Dim strFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System).ToString()
+                Dim strFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System)
                 ' The Windows file system ignores case, so this opens the Webcam.jpg written by
                 ' btnCapture. It shows the last saved file, not what picImage currently holds.
                 Process.Start(strFolder & "\rundll32.exe", strFolder & "\shimgvw.dll,ImageView_Fullscreen " & Me.TempPath & "\webcam.jpg")
@@ -459,7 +456,6 @@ Public Class frmWebcam
     Public Function SavePhoto(ByVal src As System.Drawing.Image, ByVal dest As String, _
     ByVal w As Integer) As Boolean
         Try
-            Dim imgPhotoNew As System.Drawing.Image = src
             ' The output always gets width w and picImage's image height, whatever the size of
             ' src. Example: a 400 x 320 bitmap with picImage holding 200 x 160 is saved as 200 x
             ' 160.
@@ -470,13 +466,11 @@ Public Class frmWebcam
             canvasNew.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
             canvasNew.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
             canvasNew.InterpolationMode = Drawing2D.InterpolationMode.High
-            canvasNew.DrawImage(imgPhotoNew, drNew, 0, 0, imgPhotoNew.Width, imgPhotoNew.Height, System.Drawing.GraphicsUnit.Pixel)
+            canvasNew.DrawImage(src, drNew, 0, 0, src.Width, src.Height, System.Drawing.GraphicsUnit.Pixel)
             Dim jpegICI As System.Drawing.Imaging.ImageCodecInfo = Nothing
             Dim allICIs() As System.Drawing.Imaging.ImageCodecInfo
             allICIs = System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders()
-            Dim i As Integer = 0
-            Dim aantal As Integer = allICIs.Length - 1
-            For i = 0 To aantal
+            For i As Integer = 0 To allICIs.Length - 1
                 ' If no encoder reports "JPEG", jpegICI stays Nothing and the Save below throws;
                 ' the Catch then shows the message and returns False.
                 If allICIs(i).FormatDescription.Equals("JPEG") Then
@@ -484,10 +478,9 @@ Public Class frmWebcam
                     Exit For
                 End If
             Next
-            ' imgPhotoNew is the same object as src, so the caller's image is disposed here once
-            ' it has been drawn. Callers must pass an image they no longer display.
+            ' The caller's image is disposed here once it has been drawn. Callers must pass an
+            ' image they no longer display.
             src.Dispose()
-            imgPhotoNew.Dispose()
             'Wir setzen unsere eigenen Qualitätsberechnungen fest
             Dim ScaleEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
             'Der Qualitätsgrad kann  von 0 bis 100 erfolgen.
@@ -495,10 +488,9 @@ Public Class frmWebcam
             ' Quality runs from 0 to 100; 60 trades detail for a smaller file.
             Dim ScaleEncoderParameter As New System.Drawing.Imaging.EncoderParameter(ScaleEncoder, 60L) '60% Qualität, optimiert Dateigrösse
             ScaleEncoderParameters.Param(0) = ScaleEncoderParameter
-            Dim tmpBitmap As System.Drawing.Bitmap = bmpNew
             'Das neue Bild mit den gesetzten Parametern in die Datei speichern
             Using fs As New FileStream(dest, FileMode.Create)
-                tmpBitmap.Save(fs, jpegICI, ScaleEncoderParameters)
+                bmpNew.Save(fs, jpegICI, ScaleEncoderParameters)
             End Using
 
             bmpNew.Dispose()
@@ -512,7 +504,7 @@ Public Class frmWebcam
 
 
     Public Sub SavePicture(ByVal img As Bitmap, ByVal dest As String, ByVal jpegICI As System.Drawing.Imaging.ImageCodecInfo, ByVal myEncoderParameters As System.Drawing.Imaging.EncoderParameters)
-        Dim ImgCopy As New Bitmap(CType(img, Image))
+        Dim ImgCopy As New Bitmap(img)
         'Bitmap speichern
         ImgCopy.Save(dest, jpegICI, myEncoderParameters)
     End Sub
@@ -542,20 +534,18 @@ Public Class frmWebcam
                 ' slider 2: picImage 200 x 160, bm_dest 400 x 320, file 200 x 160.
                 If resizingTrackBar.Value > 0 Then
 
-                    Dim resizingImageBox = New PictureBox
                     Dim gr_dest As Graphics
-                    Dim sliderPos As Integer = Integer.Parse(resizingTrackBar.Value)
-                    resizingImageBox.Image = picImage.Image
+                    Dim sliderPos As Integer = resizingTrackBar.Value
 
-                    bm_source = New Bitmap(resizingImageBox.Image)
+                    bm_source = New Bitmap(picImage.Image)
                     'Neue Bitmap bm_dest erschaffen.
                     Try
                         ' A very large factor can make the allocation fail; the fallback keeps the
                         ' source size, so no zoom is applied.
-                        bm_dest = New Bitmap(CInt(bm_source.Width * sliderPos), CInt(bm_source.Height * sliderPos))
+                        bm_dest = New Bitmap(bm_source.Width * sliderPos, bm_source.Height * sliderPos)
                     Catch ex As Exception
                         Debug.Print(ex.Message)
-                        bm_dest = New Bitmap(CInt(bm_source.Width), CInt(bm_source.Height))
+                        bm_dest = New Bitmap(bm_source.Width, bm_source.Height)
                     End Try
 
                     'Grafik-Variable fuer die neue Bitmap erschaffen.
@@ -568,10 +558,8 @@ Public Class frmWebcam
                     My.Computer.Audio.Play(My.Resources.camera1, AudioPlayMode.Background)
 
                     'Kopieren der Webcam
-                    Dim tmpImg As Image
                     ' bm_dest is disposed inside SavePhoto and must not be drawn again afterwards.
-                    tmpImg = bm_dest
-                    Me.SavePhoto(tmpImg, Me.TempPath & "\Webcam.jpg", Me.picImage.Image.Width)
+                    Me.SavePhoto(bm_dest, Me.TempPath & "\Webcam.jpg", Me.picImage.Image.Width)
                     'Bildausschnitt um ein deutlicheres Bild zu kreieren
                     DrawRectangle()
 
@@ -579,11 +567,9 @@ Public Class frmWebcam
                     'Minimal-Zoom, daher keine Auflösung ändern
                     My.Computer.Audio.Play(My.Resources.camera1, AudioPlayMode.Background)
 
-                    Dim tmpImg As Image
                     ' Cloned because SavePhoto disposes the image it receives; passing
                     ' picImage.Image itself would dispose the displayed picture.
-                    tmpImg = Me.picImage.Image.Clone
-                    Me.SavePhoto(tmpImg, Me.TempPath & "\Webcam.jpg", Me.picImage.Image.Width)
+                    Me.SavePhoto(Me.picImage.Image.Clone, Me.TempPath & "\Webcam.jpg", Me.picImage.Image.Width)
                     'Bildausschnitt um ein deutlicheres Bild zu kreieren
                     DrawRectangle()
 
@@ -649,9 +635,6 @@ Public Class frmWebcam
     Public Sub DrawRectangle()
 
         Try
-            Dim g As Graphics
-            g = Me.CreateGraphics()
-
             Dim p As Pen = New Pen(System.Drawing.Color.Red, 5)
 
             Dim rec = picImage.DisplayRectangle
@@ -662,7 +645,6 @@ Public Class frmWebcam
                 gr.DrawRectangle(p, rec)
             End Using
             p.Dispose()
-            g.Dispose()
 
 
         Catch ex As Exception
